@@ -36,6 +36,19 @@ Partial Class Theatre_TheatreMaster
         End Try
     End Sub
 
+    ' An outlet other than --Select-- picked in DdlOutLet becomes the session's outlet and the bill
+    ' counter shown as the current outlet, at once. A content page's own postback sends the
+    ' session's outlet back, which leaves it as it was.
+    Protected Sub DdlOutLet_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles DdlOutLet.SelectedIndexChanged
+        If DdlOutLet.SelectedValue <> "0" Then
+            Session("OutletCode") = DdlOutLet.SelectedValue
+            Session("BillCounterCode") = DdlOutLet.SelectedValue
+            Session("BillCounterName") = DdlOutLet.SelectedItem.Text
+            hidoutCode.Value = DdlOutLet.SelectedValue
+            OutletName.InnerHtml = DdlOutLet.SelectedItem.Text
+        End If
+    End Sub
+
     Private Sub FillHospitalInfo()
         Dim objDoc As New DoctorBLL
         Dim dtdoc As New DoctorDto

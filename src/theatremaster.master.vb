@@ -104,19 +104,19 @@ Partial Class Theatre_TheatreMaster
                 lblHospital.InnerText = dtmultihosp.Rows(0)("MultiHospitalName")
                 Dim arrChar() As Char
                 Dim strAdd As String = ""
-                ' DBNull parts are skipped. Empty strings are still joined, which leaves the
-                ' separators that the final trim removes.
+                ' DBNull parts are skipped, and so are empty second and third parts. An empty fourth
+                ' part leaves a trailing separator that the final trim removes.
                 If IsDBNull(dtmultihosp.Rows(0)("MultiAddress1")) = False Then
                     strAdd = dtmultihosp.Rows(0)("MultiAddress1")
                 End If
-                If IsDBNull(dtmultihosp.Rows(0)("MultiAddress2")) = False Then
+                If IsDBNull(dtmultihosp.Rows(0)("MultiAddress2")) = False AndAlso dtmultihosp.Rows(0)("MultiAddress2").ToString.Length > 0 Then
                     If strAdd.Length > 0 Then
                         strAdd = strAdd & ", " & dtmultihosp.Rows(0)("MultiAddress2")
                     Else
                         strAdd = dtmultihosp.Rows(0)("MultiAddress2")
                     End If
                 End If
-                If IsDBNull(dtmultihosp.Rows(0)("MultiAddress3")) = False Then
+                If IsDBNull(dtmultihosp.Rows(0)("MultiAddress3")) = False AndAlso dtmultihosp.Rows(0)("MultiAddress3").ToString.Length > 0 Then
                     If strAdd.Length > 0 Then
                         strAdd = strAdd & ", " & dtmultihosp.Rows(0)("MultiAddress3")
                     Else
@@ -236,7 +236,7 @@ Partial Class Theatre_TheatreMaster
 
                 ' The ExtUrl class is added when "exturl" appears in the built URL, compared
                 ' case-insensitively.
-                strHtml.AppendLine("<div id='" & row("MenuId") & "' data-url='" & strMenuUrl & "' class='SMenu " & IIf(strMenuUrl.ToLower.IndexOf("exturl") > 0, "ExtUrl", "") & "'>" & row("MenuName") & "</div>")
+                strHtml.AppendLine("<div id='" & row("MenuId") & "' data-url='" & strMenuUrl & "' class='SMenu " & IIf(strMenuUrl.ToLower.IndexOf("exturl") > -1, "ExtUrl", "") & "'>" & row("MenuName") & "</div>")
 
                 ' Only rows flagged "Y" also become toolbar buttons. They reuse the full side-menu
                 ' URL, query parameters included.
@@ -253,6 +253,7 @@ Partial Class Theatre_TheatreMaster
             Next
             If intSubMenuId > 0 Then
                 strHtml.AppendLine("</article>")
+                strHtml.AppendLine("</div>")
             End If
             If objDT.Rows.Count > 0 Then
                 menuContainer.InnerHtml = strHtml.ToString

@@ -55,7 +55,7 @@ Public Class MasterPageTests
                         "<div id='501' data-url='Ot.aspx?Nsubmenuid=501&Submenuid=51&Module=TH' class='SMenu '>Bookings</div> </article> </div> " &
                         "<div class='divMenuGroup'> <input id='ac-52' name='accordion' type='radio' /> <label class='GroupTitle' for='ac-52'>Reports</label> <article class='ac-medium'> " &
                         "<div id='502' data-url='Report.aspx?a=1&Nsubmenuid=502&Code=7&Submenuid=52&Module=TH' class='SMenu '>Daily</div> " &
-                        "<div id='503' data-url='Go.aspx?ExtUrl=1&Nsubmenuid=503&Submenuid=52&Module=TH' class='SMenu ExtUrl'>Portal</div> </article> </section>",
+                        "<div id='503' data-url='Go.aspx?ExtUrl=1&Nsubmenuid=503&Submenuid=52&Module=TH' class='SMenu ExtUrl'>Portal</div> </article> </div> </section>",
                         Open(SignIn("u", "", "U5", "d", "H5")))
         Dim page As String = Open(SignIn("u", "", "U5-none", "d", "H5"))
         Assert.Contains("There is no menu available for you. You have no rights !", page)

@@ -273,11 +273,11 @@ Partial Class Theatre_TheatreMaster
     End Sub
 
     Private Sub LoadOutLets()
-        Dim objDT_theatre As TheaterBLL
+        Dim objTheatre As TheaterBLL
         Dim _outdetails As DataTable
-        objDT_theatre = New TheaterBLL
+        objTheatre = New TheaterBLL
         _outdetails = New DataTable
-        _outdetails = objDT_theatre.Getoutlets("T", Session("HoCode"))
+        _outdetails = objTheatre.Getoutlets("T", Session("HoCode"))
 
 
         ' A session outlet that is not among this hospital's theatre outlets is cleared, so a code

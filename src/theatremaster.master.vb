@@ -28,7 +28,7 @@ Partial Class Theatre_TheatreMaster
         ' The outlet code and name are refreshed on every request, so a changed session outlet
         ' shows at once. A failure is only logged.
         Try
-            hidoutCode.Value = (Session("BillCounterCode"))
+            hidoutCode.Value = Session("BillCounterCode")
             OutletName.InnerHtml = Session("BillCounterName")
         Catch ex As Exception
             _genFn.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name &
@@ -276,7 +276,6 @@ Partial Class Theatre_TheatreMaster
         Dim objTheatre As TheaterBLL
         Dim _outdetails As DataTable
         objTheatre = New TheaterBLL
-        _outdetails = New DataTable
         _outdetails = objTheatre.Getoutlets("T", Session("HoCode"))
 
 
